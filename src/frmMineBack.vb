@@ -809,7 +809,7 @@ Public Class frmMineBack
             For Each Folder As String In vtSaveFolders
                 liWorld = Nothing
                 strWorld = ""
-                strWorldFolder = Split(Folder, "\").Last.ToString
+                strWorldFolder = IO.Path.GetFileName(Folder)
 
 
                 Try
@@ -862,7 +862,7 @@ Public Class frmMineBack
                 End If
 
                 If liWorld Is Nothing Then
-                    liWorld = lvwWorlds.Items.Add(Split(Folder, "\").Last.ToString)
+                    liWorld = lvwWorlds.Items.Add(IO.Path.GetFileName(Folder))
                     If bRefreshOnly Then
                         liWorld.ForeColor = Drawing.Color.DarkGreen
                     End If
@@ -1064,13 +1064,13 @@ Public Class frmMineBack
                 lvwWorldBackups.ListViewItemSorter = Nothing
 
                 For Each strLastBackup In vtBackupFolders
-                    liBackup = lvwWorldBackups.Items.Add(Split(strLastBackup, "\").Last.ToString)
+                    liBackup = lvwWorldBackups.Items.Add(IO.Path.GetFileName(strLastBackup))
 
 
                     liBackup.Tag = strLastBackup
 
                     liBackup.SubItems.Add(IO.Directory.GetCreationTime(strLastBackup).ToString)
-                    liBackup.SubItems.Add(IO.File.GetLastWriteTime(strLastBackup & "\Level.dat").ToString)
+                    liBackup.SubItems.Add(IO.File.GetLastWriteTime(strLastBackup & "\level.dat").ToString)
 
                     If IO.File.Exists(strLastBackup & "\" & strBackupDesc) Then
                         strDescription = IO.File.ReadAllText(strLastBackup & "\" & strBackupDesc)
@@ -1194,7 +1194,7 @@ Public Class frmMineBack
         Dim strBackupPath As String
         BackupWorld = False
 
-        strName = Split(strSourcePath, "\").Last
+        strName = IO.Path.GetFileName(strSourcePath)
 
         lNo = 0
         If IsNumeric(strNo) Then lNo = CLng(strNo)
@@ -1388,7 +1388,7 @@ L0:
         Else
             ' Falls back to looking for the executable name in this tool's own folder.
             strApp = Mid(Application.ExecutablePath, 1, Len(Application.ExecutablePath) -
-            Len(Split(Application.ExecutablePath, "\").Last.ToString)) & strMineCraftExecutableName
+            Len(IO.Path.GetFileName(Application.ExecutablePath))) & strMineCraftExecutableName
             If IO.File.Exists(strApp) Then bMineCraftFound = True
         End If
 
