@@ -365,8 +365,8 @@ Public Class frmMineBack
 
 
         If ttTagType <> TagType.Tag_Invalid Then
-            ' The decoded text includes the trailing zero byte left by ReadTag's sizing.
-            Return System.Text.Encoding.ASCII.GetString(bDataValue, 0, bDataValue.Length)
+            ' The trailing zero byte left by ReadTag's sizing is not part of the text.
+            Return System.Text.Encoding.ASCII.GetString(bDataValue, 0, bDataValue.Length - 1)
         Else
             Return "<Name not found>"
         End If
