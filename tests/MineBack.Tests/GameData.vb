@@ -1,0 +1,142 @@
+Imports System.IO
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' A temporary MineCraft data folder whose worlds the stand-in game saves. MineBack's settings
+''' point at it and at the stand-in as the game client, so a start asks for nothing.
+''' </summary>
+Public Class GameData
+    Implements IDisposable
+
+    Public Shared ReadOnly Client As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "game", "MineCraft.exe")
+    Public ReadOnly DataPath As String = Path.Combine(Path.GetTempPath(), "mineback-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly SavePath As String = Path.Combine(DataPath, "Saves")
+    Public ReadOnly BackupPath As String = Path.Combine(DataPath, "Backups")
+
+    Sub New(ParamArray worlds As String())
+        Directory.CreateDirectory(SavePath)
+        Settings.Reset()
+        Settings.Mine_Craft_Data_Path = DataPath
+        Settings.Mine_Craft_Game_Client_FileSpec = Client
+        For Each strWorld As String In worlds
+            Save(strWorld)
+        Next
+    End Sub
+
+    Friend Shared ReadOnly Property Settings As Global.MineBack.My.MySettings
+        Get
+            Return Global.MineBack.My.MySettings.Default
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Runs the stand-in game, which saves the world in the save folder.
+    ''' </summary>
+    Public Sub Save(ByVal strWorld As String, Optional ByVal strLevelName As String = "")
+        RunGame("""" & Path.Combine(SavePath, strWorld) & """" & If(strLevelName = "", "", " """ & strLevelName & """"))
+    End Sub
+
+    Public Shared Sub RunGame(ByVal strArguments As String)
+        Using game As Process = Process.Start(New ProcessStartInfo(Client, strArguments) With {.UseShellExecute = False})
+            game.WaitForExit()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The names of the world's backup folders, sorted.
+    ''' </summary>
+    Public Function Backups(ByVal strWorld As String) As String()
+        Dim strFolder As String = Path.Combine(BackupPath, strWorld)
+        If Not Directory.Exists(strFolder) Then Return {}
+        Return Directory.GetDirectories(strFolder).Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Shows MineBack's main window, the default instance that the program starts.
+    ''' </summary>
+    Public Function ShowMain() As Global.MineBack.frmMineBack
+        Dim frmMain As Global.MineBack.frmMineBack = Global.MineBack.My.MyProject.Forms.frmMineBack
+        frmMain.Show()
+        Pump()
+        Return frmMain
+    End Function
+
+    ''' <summary>
+    ''' Selects the world's row as a click would.
+    ''' </summary>
+    Public Shared Function SelectWorld(ByVal frmMain As Global.MineBack.frmMineBack, ByVal strWorld As String) As ListViewItem
+        Dim liWorld As ListViewItem = frmMain.lvwWorlds.FindItemWithText(strWorld)
+        liWorld.Selected = True
+        Pump()
+        Return liWorld
+    End Function
+
+    ''' <summary>
+    ''' The row's first iCount cells, joined by " | ".
+    ''' </summary>
+    Public Shared Function Cells(ByVal liRow As ListViewItem, ByVal iCount As Integer) As String
+        Return String.Join(" | ", liRow.SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(iCount).Select(Function(s) s.Text))
+    End Function
+
+    ''' <summary>
+    ''' Lets the window handle what is waiting: events, paints and timer ticks.
+    ''' </summary>
+    Public Shared Sub Pump(Optional ByVal iMilliseconds As Integer = 50)
+        Dim dtUntil As Date = Now.AddMilliseconds(iMilliseconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop While Now < dtUntil
+    End Sub
+
+    ''' <summary>
+    ''' Closes the window as a user would, which saves its settings, then removes the folder.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList()
+            frmOpen.Close()
+        Next
+        Pump()
+        Directory.Delete(DataPath, True)
+    End Sub
+
+End Class
+
+''' <summary>
+''' While it lives, answers each message box by clicking the next of the given buttons, the way a
+''' user would, and keeps each box's caption and text in Shown. A box beyond the answers is closed.
+''' </summary>
+Public Class MessageBoxAnswers
+    Implements IDisposable
+
+    Private WithEvents tmrLook As New Timer With {.Interval = 100}
+    Private ReadOnly qAnswers As Queue(Of String)
+    Private ReadOnly lstAnswered As New List(Of Form)
+    Public ReadOnly Shown As New List(Of String)
+
+    Sub New(ParamArray answers As String())
+        qAnswers = New Queue(Of String)(answers)
+        tmrLook.Start()
+    End Sub
+
+    Private Sub tmrLook_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrLook.Tick
+        For Each frmBox As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If frmBox.GetType().Name <> "MessageBoxForm" OrElse lstAnswered.Contains(frmBox) Then Continue For
+            lstAnswered.Add(frmBox)
+            Shown.Add(frmBox.Text & ": " & CStr(frmBox.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmBox)))
+            If qAnswers.Count = 0 Then
+                frmBox.Close()
+            Else
+                Dim strAnswer As String = qAnswers.Dequeue()
+                frmBox.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = strAnswer).PerformClick()
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        tmrLook.Dispose()
+    End Sub
+
+End Class
