@@ -877,6 +877,7 @@ Public Class frmMineBack
                         liWorld.SubItems.Add(lMinsSinceLastBackup.ToString)
                     End If
                 Else
+                    liWorld.SubItems.Item(3).Text = strLastBackup
 
                     ' The stored Dated text is parsed back with CDate, so it relies on the same
                     ' culture format used when it was written. A newer level.dat marks the row as
