@@ -81,6 +81,14 @@ Public Class GameData
     End Function
 
     ''' <summary>
+    ''' Presses F5 in the window.
+    ''' </summary>
+    Public Shared Sub PressF5(ByVal frmMain As Global.MineBack.frmMineBack)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmMain, {New KeyEventArgs(Keys.F5)})
+        Pump()
+    End Sub
+
+    ''' <summary>
     ''' Lets the window handle what is waiting: events, paints and timer ticks.
     ''' </summary>
     Public Shared Sub Pump(Optional ByVal iMilliseconds As Integer = 50)

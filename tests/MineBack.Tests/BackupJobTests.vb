@@ -1,0 +1,226 @@
+Imports System.IO
+
+''' <summary>
+''' Backup, restore, delete and cull, each clicked in the window.
+''' </summary>
+Public Class BackupJobTests
+
+    Private Shared Sub Backup(ByVal frmMain As Global.MineBack.frmMineBack, ByVal strDescription As String)
+        frmMain.txtDescribe.Text = strDescription
+        frmMain.cmdBackup.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks Cull for backups of the kind (0 any, 1 automatic, 2 manual) that are a second old.
+    ''' </summary>
+    Private Shared Function Cull(ByVal frmMain As Global.MineBack.frmMineBack, ByVal iKind As Integer, ParamArray answers As String()) As List(Of String)
+        frmMain.cmbCullWhat.SelectedIndex = iKind
+        frmMain.cmbPeriod.SelectedIndex = 0
+        frmMain.txtOlderThan.Text = "1"
+        Using boxes As New MessageBoxAnswers(answers)
+            frmMain.cmdCull.PerformClick()
+            Return boxes.Shown
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub BackupCopiesTheWorldAndListsIt()
+        Using data As New GameData("World1")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+
+            Backup(frmMain, "Before the castle")
+
+            Dim strBackup As String = Path.Combine(data.BackupPath, "World1", "World1 (1)")
+            Assert.Equal({"World1 (1)"}, data.Backups("World1"))
+            Assert.Equal(File.ReadAllBytes(Path.Combine(data.SavePath, "World1", "level.dat")), File.ReadAllBytes(Path.Combine(strBackup, "level.dat")))
+            Assert.Equal("Before the castle", File.ReadAllText(Path.Combine(strBackup, "BackupDescription.txt")))
+            Assert.Equal("World1 (1) | " & Directory.GetCreationTime(strBackup).ToString & " | " &
+                         File.GetLastWriteTime(Path.Combine(strBackup, "level.dat")).ToString & " | Before the castle",
+                         GameData.Cells(frmMain.lvwWorldBackups.Items(0), 4))
+            Assert.Equal(Directory.GetCreationTime(strBackup).ToString, frmMain.lvwWorlds.Items(0).SubItems(3).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BackupNumberMovesOnWhenTheNameIsTaken()
+        Using data As New GameData("World1")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+            Backup(frmMain, "one")
+            Backup(frmMain, "two")
+            Backup(frmMain, "three")
+            frmMain.lvwWorldBackups.FindItemWithText("World1 (1)").Selected = True
+            frmMain.lvwWorldBackups.FindItemWithText("World1 (2)").Selected = False
+            frmMain.lvwWorldBackups.FindItemWithText("World1 (3)").Selected = False
+            Using New MessageBoxAnswers("Yes")
+                frmMain.cmdDelete.PerformClick()
+            End Using
+
+            ' Two are listed, so (3) is offered; it is taken, so the backup becomes (4).
+            Backup(frmMain, "four")
+
+            Assert.Equal({"World1 (2)", "World1 (3)", "World1 (4)"}, data.Backups("World1"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RestoreBacksUpTheWorldThenPutsTheBackupBack()
+        Using data As New GameData("World1")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+            Backup(frmMain, "Original")
+            Dim bOriginal As Byte() = File.ReadAllBytes(Path.Combine(data.SavePath, "World1", "level.dat"))
+            Threading.Thread.Sleep(1100)
+            data.Save("World1", "Changed")
+            Dim bChanged As Byte() = File.ReadAllBytes(Path.Combine(data.SavePath, "World1", "level.dat"))
+
+            Using boxes As New MessageBoxAnswers("Yes", "OK")
+                frmMain.cmdRestore.PerformClick()
+
+                Assert.Equal("Restore Successfull: Restore Successfull.", boxes.Shown.Last)
+            End Using
+            Assert.Equal(bOriginal, File.ReadAllBytes(Path.Combine(data.SavePath, "World1", "level.dat")))
+            Assert.Equal(bChanged, File.ReadAllBytes(Path.Combine(data.BackupPath, "World1", "World1 (2)", "level.dat")))
+            Assert.StartsWith("Backup of World on ", File.ReadAllText(Path.Combine(data.BackupPath, "World1", "World1 (2)", "BackupDescription.txt")))
+            Assert.True(GameData.Settings.Show_Restore_Warning)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RestoreNoticeAnsweredNoIsNotShownAgain()
+        Using data As New GameData("World1")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+            Backup(frmMain, "Original")
+
+            Using boxes As New MessageBoxAnswers("No", "OK", "OK")
+                frmMain.cmdRestore.PerformClick()
+                frmMain.cmdRestore.PerformClick()
+
+                Assert.False(GameData.Settings.Show_Restore_Warning)
+                Assert.Equal(3, boxes.Shown.Count)
+                Assert.StartsWith("Restore Successfull", boxes.Shown(2))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesEverySelectedBackupOnlyOnYes()
+        Using data As New GameData("World1")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+            Backup(frmMain, "one")
+            Backup(frmMain, "two")
+            Backup(frmMain, "three")
+            frmMain.lvwWorldBackups.FindItemWithText("World1 (1)").Selected = True
+            frmMain.lvwWorldBackups.FindItemWithText("World1 (2)").Selected = True
+            frmMain.lvwWorldBackups.FindItemWithText("World1 (3)").Selected = False
+
+            Using New MessageBoxAnswers("No")
+                frmMain.cmdDelete.PerformClick()
+            End Using
+            Assert.Equal(3, data.Backups("World1").Length)
+
+            Using New MessageBoxAnswers("Yes")
+                frmMain.cmdDelete.PerformClick()
+            End Using
+            Assert.Equal({"World1 (3)"}, data.Backups("World1"))
+            Assert.Equal(1, frmMain.lvwWorldBackups.Items.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CullDeletesOldBackupsButNotTheNewest()
+        Using data As New GameData("World1")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+            Backup(frmMain, "one")
+            Threading.Thread.Sleep(1100)
+            Backup(frmMain, "two")
+            Threading.Thread.Sleep(1100)
+            Backup(frmMain, "three")
+            Threading.Thread.Sleep(1100)
+
+            Dim shown = Cull(frmMain, 0, "Yes", "OK")
+
+            Assert.Equal({"World1 (3)"}, data.Backups("World1"))
+            Assert.StartsWith("Culled Old Backups: Culled 2", shown.Last)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CullByKindDeletesOnlyThatKind()
+        Using data As New GameData("World1")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+            Threading.Thread.Sleep(1100)
+            data.Save("World1")
+            GameData.PressF5(frmMain)
+            Threading.Thread.Sleep(1100)
+            Backup(frmMain, "mine")
+            Threading.Thread.Sleep(1100)
+            Backup(frmMain, "newest")
+            Threading.Thread.Sleep(1100)
+            Assert.Equal({"World1 (2)", "World1 (3)", "World1 (Auto)"}, data.Backups("World1"))
+
+            Cull(frmMain, 1, "Yes", "OK")
+            Assert.Equal({"World1 (2)", "World1 (3)"}, data.Backups("World1"))
+
+            Cull(frmMain, 2, "Yes", "OK")
+            Assert.Equal({"World1 (3)"}, data.Backups("World1"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CullDeclinedDeletesNothing()
+        Using data As New GameData("World1")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+            Backup(frmMain, "one")
+            Backup(frmMain, "two")
+            Threading.Thread.Sleep(2100)
+
+            Dim shown = Cull(frmMain, 0, "No")
+
+            Assert.Single(shown)
+            Assert.Equal(2, data.Backups("World1").Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CullNeverTakesTheOnlyBackup()
+        Using data As New GameData("World1")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+            Backup(frmMain, "one")
+            Threading.Thread.Sleep(1100)
+
+            Dim shown = Cull(frmMain, 0, "OK")
+
+            Assert.StartsWith("No Suitalbe Backups: There is only the current backup", shown.Single())
+            Assert.Single(data.Backups("World1"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CullWithNoWorldSelectedAsksForOne()
+        Using data As New GameData("World1", "World2")
+            Dim frmMain = data.ShowMain()
+            GameData.SelectWorld(frmMain, "World1")
+            Backup(frmMain, "one")
+            Backup(frmMain, "two")
+            ' The selected world's folder goes, and the timer's refresh drops its row.
+            Directory.Delete(Path.Combine(data.SavePath, "World1"), True)
+            frmMain.txtBackupInterval.Text = "0"
+            GameData.Pump(500)
+            Assert.Empty(frmMain.lvwWorlds.SelectedItems)
+
+            Dim shown = Cull(frmMain, 0, "OK")
+
+            Assert.Equal("All Worlds culling not supported: Please Select a world to Cull", shown.Single())
+            Assert.Equal(2, data.Backups("World1").Length)
+        End Using
+    End Sub
+
+End Class
