@@ -17,7 +17,7 @@ Public Class BackupJobTests
         frmMain.cmbCullWhat.SelectedIndex = iKind
         frmMain.cmbPeriod.SelectedIndex = 0
         frmMain.txtOlderThan.Text = "1"
-        Using boxes As New MessageBoxAnswers(answers)
+        Using boxes As New DialogAnswers(answers)
             frmMain.cmdCull.PerformClick()
             Return boxes.Shown
         End Using
@@ -53,7 +53,7 @@ Public Class BackupJobTests
             frmMain.lvwWorldBackups.FindItemWithText("World1 (1)").Selected = True
             frmMain.lvwWorldBackups.FindItemWithText("World1 (2)").Selected = False
             frmMain.lvwWorldBackups.FindItemWithText("World1 (3)").Selected = False
-            Using New MessageBoxAnswers("Yes")
+            Using New DialogAnswers("Yes")
                 frmMain.cmdDelete.PerformClick()
             End Using
 
@@ -75,7 +75,7 @@ Public Class BackupJobTests
             data.Save("World1", "Changed")
             Dim bChanged As Byte() = File.ReadAllBytes(Path.Combine(data.SavePath, "World1", "level.dat"))
 
-            Using boxes As New MessageBoxAnswers("Yes", "OK")
+            Using boxes As New DialogAnswers("Yes", "OK")
                 frmMain.cmdRestore.PerformClick()
 
                 Assert.Equal("Restore Successfull: Restore Successfull.", boxes.Shown.Last)
@@ -94,7 +94,7 @@ Public Class BackupJobTests
             GameData.SelectWorld(frmMain, "World1")
             Backup(frmMain, "Original")
 
-            Using boxes As New MessageBoxAnswers("No", "OK", "OK")
+            Using boxes As New DialogAnswers("No", "OK", "OK")
                 frmMain.cmdRestore.PerformClick()
                 frmMain.cmdRestore.PerformClick()
 
@@ -117,12 +117,12 @@ Public Class BackupJobTests
             frmMain.lvwWorldBackups.FindItemWithText("World1 (2)").Selected = True
             frmMain.lvwWorldBackups.FindItemWithText("World1 (3)").Selected = False
 
-            Using New MessageBoxAnswers("No")
+            Using New DialogAnswers("No")
                 frmMain.cmdDelete.PerformClick()
             End Using
             Assert.Equal(3, data.Backups("World1").Length)
 
-            Using New MessageBoxAnswers("Yes")
+            Using New DialogAnswers("Yes")
                 frmMain.cmdDelete.PerformClick()
             End Using
             Assert.Equal({"World1 (3)"}, data.Backups("World1"))

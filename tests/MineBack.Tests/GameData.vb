@@ -17,7 +17,9 @@ Public Class GameData
 
     Sub New(ParamArray worlds As String())
         Directory.CreateDirectory(SavePath)
-        Settings.Reset()
+        For Each spSetting As Configuration.SettingsProperty In Settings.Properties
+            Settings(spSetting.Name) = Convert.ChangeType(spSetting.DefaultValue, spSetting.PropertyType)
+        Next
         Settings.Mine_Craft_Data_Path = DataPath
         Settings.Mine_Craft_Game_Client_FileSpec = Client
         For Each strWorld As String In worlds
@@ -113,10 +115,12 @@ Public Class GameData
 End Class
 
 ''' <summary>
-''' While it lives, answers each message box by clicking the next of the given buttons, the way a
-''' user would, and keeps each box's caption and text in Shown. A box beyond the answers is closed.
+''' While it lives, answers each dialog that opens with the next of the given answers, the way a
+''' user would, and keeps each box's caption (and a message box's text) in Shown. A message box is
+''' answered by clicking the named button; a folder or file prompt by picking the path given and
+''' clicking OK or Open, or by clicking Cancel. A dialog beyond the answers is closed.
 ''' </summary>
-Public Class MessageBoxAnswers
+Public Class DialogAnswers
     Implements IDisposable
 
     Private WithEvents tmrLook As New Timer With {.Interval = 100}
@@ -129,16 +133,58 @@ Public Class MessageBoxAnswers
         tmrLook.Start()
     End Sub
 
+    Private Shared Function AllControls(ByVal ctlParent As Control) As IEnumerable(Of Control)
+        Return ctlParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Private Shared Sub Click(ByVal frmDialog As Form, ByVal strButton As String)
+        AllControls(frmDialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = strButton).PerformClick()
+    End Sub
+
+    Private Shared Function RealPath(ByVal tnFolder As TreeNode) As String
+        Return CStr(tnFolder.GetType().GetProperty("RealPath").GetValue(tnFolder)) & ""
+    End Function
+
+    ''' <summary>
+    ''' Opens a folder prompt's tree down to strPath, as a user clicks through it: from the desktop
+    ''' into My Computer, then each time into the folder that holds the path.
+    ''' </summary>
+    Private Shared Function FindFolder(ByVal tvFolders As TreeView, ByVal strPath As String) As TreeNode
+        Dim tnFolder As TreeNode = tvFolders.Nodes(0)
+        Do
+            tnFolder.Expand()
+            Dim tnNext As TreeNode = tnFolder.Nodes.Cast(Of TreeNode).
+                Where(Function(n) strPath = RealPath(n) OrElse strPath.StartsWith(RealPath(n).TrimEnd("/"c) & "/")).
+                OrderByDescending(Function(n) RealPath(n).Length).FirstOrDefault()
+            If tnNext Is Nothing AndAlso tnFolder Is tvFolders.Nodes(0) Then tnNext = tnFolder.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "My Computer")
+            If tnNext Is Nothing Then Return tnFolder
+            tnFolder = tnNext
+        Loop Until RealPath(tnFolder) = strPath
+        Return tnFolder
+    End Function
+
     Private Sub tmrLook_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrLook.Tick
-        For Each frmBox As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If frmBox.GetType().Name <> "MessageBoxForm" OrElse lstAnswered.Contains(frmBox) Then Continue For
-            lstAnswered.Add(frmBox)
-            Shown.Add(frmBox.Text & ": " & CStr(frmBox.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmBox)))
+        For Each frmDialog As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If frmDialog.GetType().Assembly IsNot GetType(Form).Assembly OrElse Not frmDialog.Visible OrElse lstAnswered.Contains(frmDialog) Then Continue For
+            ' A prompt's form is shown again for its next use.
+            lstAnswered.Add(frmDialog)
+            AddHandler frmDialog.VisibleChanged, Sub() lstAnswered.Remove(frmDialog)
+            Dim fiText As FieldInfo = frmDialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Shown.Add(frmDialog.Text & If(fiText Is Nothing, "", ": " & CStr(fiText.GetValue(frmDialog))))
             If qAnswers.Count = 0 Then
-                frmBox.Close()
+                frmDialog.Close()
+                Continue For
+            End If
+            Dim strAnswer As String = qAnswers.Dequeue()
+            Dim tvFolders As Control = AllControls(frmDialog).FirstOrDefault(Function(c) TypeOf c Is TreeView)
+            If fiText IsNot Nothing OrElse strAnswer = "Cancel" Then
+                Click(frmDialog, strAnswer)
+            ElseIf tvFolders IsNot Nothing Then
+                DirectCast(tvFolders, TreeView).SelectedNode = FindFolder(DirectCast(tvFolders, TreeView), strAnswer)
+                Click(frmDialog, "OK")
             Else
-                Dim strAnswer As String = qAnswers.Dequeue()
-                frmBox.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = strAnswer).PerformClick()
+                AllControls(frmDialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strAnswer
+                Click(frmDialog, "Open")
             End If
         Next
     End Sub
