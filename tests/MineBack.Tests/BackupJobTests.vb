@@ -11,6 +11,24 @@ Public Class BackupJobTests
     End Sub
 
     ''' <summary>
+    ''' Shows the window with World1 selected, then backs it up once for each description.
+    ''' </summary>
+    Private Shared Function ShowWithBackups(ByVal data As GameData, ParamArray descriptions As String()) As Global.MineBack.frmMineBack
+        Dim frmMain = data.ShowMain()
+        GameData.SelectWorld(frmMain, "World1")
+        For Each strDescription As String In descriptions
+            Backup(frmMain, strDescription)
+        Next
+        Return frmMain
+    End Function
+
+    Private Shared Sub SelectBackups(ByVal frmMain As Global.MineBack.frmMineBack, ParamArray names As String())
+        For Each liBackup As ListViewItem In frmMain.lvwWorldBackups.Items
+            liBackup.Selected = names.Contains(liBackup.Text)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Clicks Cull for backups of the kind (0 any, 1 automatic, 2 manual) that are a second old.
     ''' </summary>
     Private Shared Function Cull(ByVal frmMain As Global.MineBack.frmMineBack, ByVal iKind As Integer, ParamArray answers As String()) As List(Of String)
@@ -26,9 +44,9 @@ Public Class BackupJobTests
     <Fact>
     Public Sub BackupCopiesTheWorldAndListsIt()
         Using data As New GameData("World1")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
+            Dim frmMain = ShowWithBackups(data)
 
+            frmMain.chkBackupSonar.Checked = True
             Backup(frmMain, "Before the castle")
 
             Dim strBackup As String = Path.Combine(data.BackupPath, "World1", "World1 (1)")
@@ -45,14 +63,8 @@ Public Class BackupJobTests
     <Fact>
     Public Sub BackupNumberMovesOnWhenTheNameIsTaken()
         Using data As New GameData("World1")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
-            Backup(frmMain, "one")
-            Backup(frmMain, "two")
-            Backup(frmMain, "three")
-            frmMain.lvwWorldBackups.FindItemWithText("World1 (1)").Selected = True
-            frmMain.lvwWorldBackups.FindItemWithText("World1 (2)").Selected = False
-            frmMain.lvwWorldBackups.FindItemWithText("World1 (3)").Selected = False
+            Dim frmMain = ShowWithBackups(data, "one", "two", "three")
+            SelectBackups(frmMain, "World1 (1)")
             Using New DialogAnswers("Yes")
                 frmMain.cmdDelete.PerformClick()
             End Using
@@ -67,9 +79,7 @@ Public Class BackupJobTests
     <Fact>
     Public Sub RestoreBacksUpTheWorldThenPutsTheBackupBack()
         Using data As New GameData("World1")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
-            Backup(frmMain, "Original")
+            Dim frmMain = ShowWithBackups(data, "Original")
             Dim bOriginal As Byte() = File.ReadAllBytes(Path.Combine(data.SavePath, "World1", "level.dat"))
             Threading.Thread.Sleep(1100)
             data.Save("World1", "Changed")
@@ -90,9 +100,7 @@ Public Class BackupJobTests
     <Fact>
     Public Sub RestoreNoticeAnsweredNoIsNotShownAgain()
         Using data As New GameData("World1")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
-            Backup(frmMain, "Original")
+            Dim frmMain = ShowWithBackups(data, "Original")
 
             Using boxes As New DialogAnswers("No", "OK", "OK")
                 frmMain.cmdRestore.PerformClick()
@@ -108,14 +116,8 @@ Public Class BackupJobTests
     <Fact>
     Public Sub DeleteRemovesEverySelectedBackupOnlyOnYes()
         Using data As New GameData("World1")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
-            Backup(frmMain, "one")
-            Backup(frmMain, "two")
-            Backup(frmMain, "three")
-            frmMain.lvwWorldBackups.FindItemWithText("World1 (1)").Selected = True
-            frmMain.lvwWorldBackups.FindItemWithText("World1 (2)").Selected = True
-            frmMain.lvwWorldBackups.FindItemWithText("World1 (3)").Selected = False
+            Dim frmMain = ShowWithBackups(data, "one", "two", "three")
+            SelectBackups(frmMain, "World1 (1)", "World1 (2)")
 
             Using New DialogAnswers("No")
                 frmMain.cmdDelete.PerformClick()
@@ -133,9 +135,7 @@ Public Class BackupJobTests
     <Fact>
     Public Sub CullDeletesOldBackupsButNotTheNewest()
         Using data As New GameData("World1")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
-            Backup(frmMain, "one")
+            Dim frmMain = ShowWithBackups(data, "one")
             Threading.Thread.Sleep(1100)
             Backup(frmMain, "two")
             Threading.Thread.Sleep(1100)
@@ -152,8 +152,7 @@ Public Class BackupJobTests
     <Fact>
     Public Sub CullByKindDeletesOnlyThatKind()
         Using data As New GameData("World1")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
+            Dim frmMain = ShowWithBackups(data)
             Threading.Thread.Sleep(1100)
             data.Save("World1")
             GameData.PressF5(frmMain)
@@ -175,10 +174,7 @@ Public Class BackupJobTests
     <Fact>
     Public Sub CullDeclinedDeletesNothing()
         Using data As New GameData("World1")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
-            Backup(frmMain, "one")
-            Backup(frmMain, "two")
+            Dim frmMain = ShowWithBackups(data, "one", "two")
             Threading.Thread.Sleep(2100)
 
             Dim shown = Cull(frmMain, 0, "No")
@@ -191,9 +187,7 @@ Public Class BackupJobTests
     <Fact>
     Public Sub CullNeverTakesTheOnlyBackup()
         Using data As New GameData("World1")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
-            Backup(frmMain, "one")
+            Dim frmMain = ShowWithBackups(data, "one")
             Threading.Thread.Sleep(1100)
 
             Dim shown = Cull(frmMain, 0, "OK")
@@ -206,10 +200,7 @@ Public Class BackupJobTests
     <Fact>
     Public Sub CullWithNoWorldSelectedAsksForOne()
         Using data As New GameData("World1", "World2")
-            Dim frmMain = data.ShowMain()
-            GameData.SelectWorld(frmMain, "World1")
-            Backup(frmMain, "one")
-            Backup(frmMain, "two")
+            Dim frmMain = ShowWithBackups(data, "one", "two")
             ' The selected world's folder goes, and the timer's refresh drops its row.
             Directory.Delete(Path.Combine(data.SavePath, "World1"), True)
             frmMain.txtBackupInterval.Text = "0"
