@@ -166,8 +166,8 @@ Public Class DialogAnswers
     Private Sub tmrLook_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrLook.Tick
         For Each frmDialog As Form In Application.OpenForms.Cast(Of Form).ToList()
             If frmDialog.GetType().Assembly IsNot GetType(Form).Assembly OrElse Not frmDialog.Visible OrElse lstAnswered.Contains(frmDialog) Then Continue For
-            ' A prompt's form is shown again for its next use.
             lstAnswered.Add(frmDialog)
+            ' A prompt's form is shown again for its next use, so once hidden it may be answered again.
             AddHandler frmDialog.VisibleChanged, Sub() lstAnswered.Remove(frmDialog)
             Dim fiText As FieldInfo = frmDialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Shown.Add(frmDialog.Text & If(fiText Is Nothing, "", ": " & CStr(fiText.GetValue(frmDialog))))
@@ -176,11 +176,11 @@ Public Class DialogAnswers
                 Continue For
             End If
             Dim strAnswer As String = qAnswers.Dequeue()
-            Dim tvFolders As Control = AllControls(frmDialog).FirstOrDefault(Function(c) TypeOf c Is TreeView)
+            Dim tvFolders As TreeView = AllControls(frmDialog).OfType(Of TreeView).FirstOrDefault()
             If fiText IsNot Nothing OrElse strAnswer = "Cancel" Then
                 Click(frmDialog, strAnswer)
             ElseIf tvFolders IsNot Nothing Then
-                DirectCast(tvFolders, TreeView).SelectedNode = FindFolder(DirectCast(tvFolders, TreeView), strAnswer)
+                tvFolders.SelectedNode = FindFolder(tvFolders, strAnswer)
                 Click(frmDialog, "OK")
             Else
                 AllControls(frmDialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strAnswer
