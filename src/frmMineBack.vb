@@ -1396,9 +1396,9 @@ L0:
 
         If bMineCraftFound Then
             Try
-                ' With Wait set to True, Shell blocks this thread until the game client exits. The
-                ' form and the auto-backup timer do not respond while the game runs.
-                Shell(strApp, AppWinStyle.NormalFocus, True)
+                ' With Wait set to False, Shell returns at once, so the form and the auto-backup
+                ' timer go on while the game runs.
+                Shell(strApp, AppWinStyle.NormalFocus, False)
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Failed to Launch")
             End Try

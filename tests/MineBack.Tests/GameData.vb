@@ -47,6 +47,20 @@ Public Class GameData
     End Sub
 
     ''' <summary>
+    ''' Waits, as a user would, until the game that MineBack launched has saved the world, and a
+    ''' little longer, so that its level.dat is whole.
+    ''' </summary>
+    Public Shared Sub WaitForSave(ByVal strWorldFolder As String)
+        Dim fiLevel As New FileInfo(Path.Combine(strWorldFolder, "level.dat"))
+        Dim dtUntil As Date = Now.AddSeconds(30)
+        Do Until Now > dtUntil OrElse (fiLevel.Exists AndAlso fiLevel.Length > 0)
+            Pump()
+            fiLevel.Refresh()
+        Loop
+        Pump(500)
+    End Sub
+
+    ''' <summary>
     ''' The names of the world's backup folders, sorted.
     ''' </summary>
     Public Function Backups(ByVal strWorld As String) As String()

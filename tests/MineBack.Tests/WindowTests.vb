@@ -13,6 +13,7 @@ Public Class WindowTests
             Dim frmMain = data.ShowMain()
 
             frmMain.cmdLaunch.PerformClick()
+            GameData.WaitForSave(Path.Combine(data.SavePath, "Launched"))
             GameData.PressF5(frmMain)
 
             Assert.Equal("Launched | Castle", GameData.Cells(frmMain.lvwWorlds.FindItemWithText("Launched"), 2))
@@ -26,8 +27,23 @@ Public Class WindowTests
             Dim frmMain = data.ShowMain()
 
             frmMain.cmdLaunch.PerformClick()
+            GameData.WaitForSave(Path.Combine(data.SavePath, "Quoted"))
 
             Assert.True(File.Exists(Path.Combine(data.SavePath, "Quoted", "level.dat")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LaunchLeavesTheWindowWorkingWhileTheGameRuns()
+        Using data As New GameData("World1")
+            GameData.Settings.Mine_Craft_Game_Client_FileSpec = "/bin/sleep 5"
+            Dim frmMain = data.ShowMain()
+
+            ' The game plays for five seconds, and the click comes back before it ends.
+            Dim swClick As Stopwatch = Stopwatch.StartNew()
+            frmMain.cmdLaunch.PerformClick()
+
+            Assert.InRange(swClick.ElapsedMilliseconds, 0, 3000)
         End Using
     End Sub
 
