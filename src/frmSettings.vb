@@ -37,7 +37,7 @@ Public Class frmSettings
         ' With AddExtension on, a typed name with no extension gets this default appended.
         fileBrowse.DefaultExt = strExt
         fileBrowse.AddExtension = True
-        fileBrowse.FileName = txtGameExecutable.Text.ToString()
+        fileBrowse.FileName = txtFile.Text.ToString()
         fileBrowse.CheckPathExists = True
         fileBrowse.InitialDirectory = txtGameClient.Text.ToString()
         fileBrowse.Title = strTitle

@@ -132,7 +132,8 @@ End Class
 ''' While it lives, answers each dialog that opens with the next of the given answers, the way a
 ''' user would, and keeps each box's caption (and a message box's text) in Shown. A message box is
 ''' answered by clicking the named button; a folder or file prompt by picking the path given and
-''' clicking OK or Open, or by clicking Cancel. A dialog beyond the answers is closed.
+''' clicking OK or Open, or by clicking Open as it stands or Cancel. A dialog beyond the answers is
+''' closed.
 ''' </summary>
 Public Class DialogAnswers
     Implements IDisposable
@@ -183,6 +184,8 @@ Public Class DialogAnswers
             lstAnswered.Add(frmDialog)
             ' A prompt's form is shown again for its next use, so once hidden it may be answered again.
             AddHandler frmDialog.VisibleChanged, Sub() lstAnswered.Remove(frmDialog)
+            ' A prompt that this box covers is answered again once the box has gone.
+            lstAnswered.RemoveAll(Function(f) f IsNot frmDialog)
             Dim fiText As FieldInfo = frmDialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Shown.Add(frmDialog.Text & If(fiText Is Nothing, "", ": " & CStr(fiText.GetValue(frmDialog))))
             If qAnswers.Count = 0 Then
@@ -191,8 +194,9 @@ Public Class DialogAnswers
             End If
             Dim strAnswer As String = qAnswers.Dequeue()
             Dim tvFolders As TreeView = AllControls(frmDialog).OfType(Of TreeView).FirstOrDefault()
-            If fiText IsNot Nothing OrElse strAnswer = "Cancel" Then
-                Click(frmDialog, strAnswer)
+            If fiText IsNot Nothing OrElse strAnswer = "Cancel" OrElse strAnswer = "Open" Then
+                ' Clicked after the tick, so that a box the click opens is answered by later ticks.
+                frmDialog.BeginInvoke(New Action(Sub() Click(frmDialog, strAnswer)))
             ElseIf tvFolders IsNot Nothing Then
                 tvFolders.SelectedNode = FindFolder(tvFolders, strAnswer)
                 Click(frmDialog, "OK")

@@ -99,6 +99,18 @@ Public Class WindowTests
             Assert.Equal(Path.Combine(strOther, "Saves"), GameData.Settings.Mine_Craft_Save_Folder)
             Assert.Equal(Path.Combine(strOther, "Backups"), GameData.Settings.Mine_Craft_Backup_Folder)
             Assert.Equal(GameData.Client, GameData.Settings.Mine_Craft_Game_Client_FileSpec)
+
+            ' A client typed in the box stays when its prompt is opened and left as it is. The copy
+            ' outlasts the test, since the prompt opens next time in the folder it last showed.
+            Dim strCopy As String = Path.Combine(strGameFolder, "MineCraft2.exe")
+            File.Copy(GameData.Client, strCopy, True)
+            frmSetup.txtGameClient.Text = strCopy
+            Using boxes As New DialogAnswers("Open")
+                frmSetup.cmdClientSpec.PerformClick()
+
+                Assert.Single(boxes.Shown)
+            End Using
+            Assert.Equal(strCopy, GameData.Settings.Mine_Craft_Game_Client_FileSpec)
             frmSetup.Close()
             GameData.PressF5(frmMain)
             Assert.Equal({"World7"}, frmMain.lvwWorlds.Items.Cast(Of ListViewItem).Select(Function(r) r.Text))
