@@ -695,9 +695,9 @@ Public Class frmMineBack
         RefreshWorlds()
 
         If My.Settings.Item("Last_World_Selected").ToString <> "" Then
-            liWorld = lvwWorlds.FindItemWithText(My.Settings.Item("Last_World_Selected").ToString)
+            liWorld = lvwWorlds.FindItemWithText(My.Settings.Item("Last_World_Selected").ToString, False, 0, False)
             If Not liWorld Is Nothing Then
-                lvwWorlds.FindItemWithText(My.Settings.Item("Last_World_Selected").ToString).Selected = True
+                lvwWorlds.FindItemWithText(My.Settings.Item("Last_World_Selected").ToString, False, 0, False).Selected = True
             End If
         End If
 
@@ -858,7 +858,7 @@ Public Class frmMineBack
                 strLastBackup = GetLastBackupDateForWorld(strWorldFolder, sdWorld, lMinsSinceLastBackup, bHasBackup)
 
                 If bRefreshOnly Then
-                    liWorld = lvwWorlds.FindItemWithText(strWorldFolder)
+                    liWorld = lvwWorlds.FindItemWithText(strWorldFolder, False, 0, False)
                 End If
 
                 If liWorld Is Nothing Then

@@ -31,6 +31,21 @@ Public Class WatchTests
     End Sub
 
     <Fact>
+    Public Sub WorldsWhoseNamesStartAlikeKeepTheirOwnRows()
+        Using data As New GameData("World1")
+            Threading.Thread.Sleep(1100)
+            data.Save("World10", "Ten")
+            GameData.Settings.Last_World_Selected = "World1"
+            Dim frmMain = data.ShowMain()
+            Assert.Equal("World1", frmMain.lvwWorlds.SelectedItems(0).Text)
+
+            GameData.PressF5(frmMain)
+
+            Assert.Equal({"World10 | Ten", "World1 | World1"}, frmMain.lvwWorlds.Items.Cast(Of ListViewItem).Select(Function(r) GameData.Cells(r, 2)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChangedWorldWithoutBackupGetsItsFirstAutomaticBackup()
         Using data As New GameData()
             data.Save("World1", "Desert Run")
