@@ -442,7 +442,7 @@ Public Class frmMineBack
             'cmbCullWhat
             My.Settings.Item("Cull_What") = cmbCullWhat.SelectedIndex
             My.Settings.Item("Cull_Period") = cmbPeriod.SelectedIndex
-            My.Settings.Item("Cull_Older_Than_Value") = CInt(txtOlderThan.Text.ToString)
+            My.Settings.Item("Cull_Older_Than_Value") = CInt(Val(txtOlderThan.Text.ToString))
 
             'Store current selected index
             If lvwWorlds.SelectedItems.Count > 0 Then
@@ -1532,7 +1532,7 @@ L0:
 
         Dim lOLderThan As Long
         strPeriod = "m"
-        lOLderThan = CInt(txtOlderThan.Text.ToString)
+        lOLderThan = CInt(Val(txtOlderThan.Text.ToString))
 
         If Not cmbPeriod.SelectedItem Is Nothing Then
             vaDescriptor = DirectCast(cmbPeriod.SelectedItem, ValueAndDescription)

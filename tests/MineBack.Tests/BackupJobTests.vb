@@ -185,6 +185,26 @@ Public Class BackupJobTests
     End Sub
 
     <Fact>
+    Public Sub CullAndCloseTakeAnAgeThatIsNoNumber()
+        Using data As New GameData("World1")
+            Dim frmMain = ShowWithBackups(data, "one", "two")
+            frmMain.cmbCullWhat.SelectedIndex = 0
+            frmMain.txtOlderThan.Text = ""
+
+            Using boxes As New DialogAnswers("No")
+                frmMain.cmdCull.PerformClick()
+
+                Assert.StartsWith("Delete Archive Backups: Are you sure you want to permenently delete Any backups which are older than 0 ", boxes.Shown.Single())
+            End Using
+
+            frmMain.txtOlderThan.Text = "x"
+            frmMain.Close()
+            GameData.Settings.Reload()
+            Assert.Equal("World1", GameData.Settings.Last_World_Selected)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CullNeverTakesTheOnlyBackup()
         Using data As New GameData("World1")
             Dim frmMain = ShowWithBackups(data, "one")
