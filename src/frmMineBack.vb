@@ -248,7 +248,9 @@ Public Class frmMineBack
                 'during the READ for processing and are NOT USABLE with the data stream
 
             Case TagType.Tag_Int_Array
-                lDataSize = CByte(GetLength(iIndex, strDataStream)) * 4
+                ' The element count is a 4-byte big-endian number, read as for a list.
+                lDataSize = GetLong(CLng(iIndex), strDataStream) * 4
+                iIndex += 4
 
                 'Handle these sub types specifically
 

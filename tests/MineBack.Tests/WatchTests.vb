@@ -126,6 +126,7 @@ Public Class WatchTests
             {"Double", Tag(6, "BorderSize", 64, 0, 0, 0, 0, 0, 0, 0)},
             {"String", Tag(8, "generatorName", NbtText("default"))},
             {"Array", Tag(7, "Blocks", 0, 0, 0, 3, 7, 7, 7)},
+            {"UUID", Tag(11, "UUID", 0, 0, 0, 2, 0, 0, 0, 1, 0, 0, 0, 2)},
             {"List", Tag(9, "Pos", {CByte(6), CByte(0), CByte(0), CByte(0), CByte(2)}.Concat(New Byte(15) {}).ToArray())},
             {"Compound", Tag(10, "Player").Concat(Tag(1, "OnGround", 1)).Concat({CByte(0)}).ToArray()}}
         Using data As New GameData()
