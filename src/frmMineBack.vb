@@ -775,7 +775,7 @@ Public Class frmMineBack
             Dim vtSaveFolders As IEnumerable(Of String)
             Dim bTemp As Byte()
             Dim sdWorld As Date
-            Dim fs As IO.FileStream
+            Dim fs As IO.FileStream = Nothing
             Dim gzs As GZipStream
             Dim liWorld As ListViewItem
             Dim strWorldFolder, strFolderName, strWorld, strLastBackup As String
@@ -811,6 +811,7 @@ Public Class frmMineBack
             For Each Folder As String In vtSaveFolders
                 liWorld = Nothing
                 strWorld = ""
+                sdWorld = Nothing
                 strWorldFolder = IO.Path.GetFileName(Folder)
 
 
@@ -854,6 +855,7 @@ Public Class frmMineBack
 
 
                 Catch ex As Exception
+                    If Not fs Is Nothing Then fs.Close()
                     strWorld = "(Level Data Locked) " & ex.Message & " " & strWorld
                 End Try
 
