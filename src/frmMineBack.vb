@@ -366,7 +366,7 @@ Public Class frmMineBack
 
 
 
-        If ttTagType <> TagType.Tag_Invalid Then
+        If strTemp = strLevelName Then
             ' The trailing zero byte left by ReadTag's sizing is not part of the text.
             Return System.Text.Encoding.ASCII.GetString(bDataValue, 0, bDataValue.Length - 1)
         Else
