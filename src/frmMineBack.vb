@@ -571,7 +571,7 @@ Public Class frmMineBack
             ofdApp.Title = "Select Location of MineCraft Game Client Executable"
             If ofdApp.ShowDialog = Windows.Forms.DialogResult.OK Then
                 strMineCraftApp = ofdApp.FileName
-                strMineCraftAppPath = IO.Path.GetFullPath(strMineCraftApp)
+                strMineCraftAppPath = IO.Path.GetDirectoryName(strMineCraftApp)
             Else
                 MessageBox.Show("Unable to Establish MineCraft Executable path!" & vbNewLine & vbNewLine &
                 "This application will be unable to Launch the Minecraft Game Client.",
