@@ -1209,7 +1209,7 @@ Public Class frmMineBack
         Do While IO.Directory.Exists(strBackupPath)
             If IsNumeric(strNo) Then
                 strNo = ""
-            Else
+            ElseIf strNo <> "" Then
                 strNo = Trim(strNo) & " "
             End If
             lNo = lNo + 1
