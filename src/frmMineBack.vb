@@ -393,8 +393,8 @@ Public Class frmMineBack
     End Sub
 
     Private Sub frmMineBack_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        ' 116 is the key code of F5. KeyPreview is on, so this fires whichever control has focus.
-        If e.KeyValue = 116 Then
+        ' KeyPreview is on, so this fires whichever control has focus.
+        If e.KeyCode = Keys.F5 Then
             RefreshWorlds(True)
             RefreshBackups(True)
         End If
