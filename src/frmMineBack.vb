@@ -1273,8 +1273,8 @@ Public Class frmMineBack
 
         On Error GoTo L0
 
-        ' -1 is True, so existing files are overwritten. Any error is reported and returns False.
-        fsObject.CopyFolder(strBackup, strWorld, -1)
+        ' Existing files are overwritten. Any error is reported and returns False.
+        fsObject.CopyFolder(strBackup, strWorld, True)
 
         RestoreWorld = True
 
