@@ -1271,7 +1271,7 @@ Public Class frmMineBack
 
     Private Function RestoreWorld(ByVal strWorld As String, ByVal strBackup As String) As Boolean
 
-        On Error GoTo L0
+        On Error GoTo RestoreFailed
 
         ' Existing files are overwritten. Any error is reported and returns False.
         fsObject.CopyFolder(strBackup, strWorld, True)
@@ -1279,7 +1279,7 @@ Public Class frmMineBack
         RestoreWorld = True
 
         Exit Function
-L0:
+RestoreFailed:
         MsgBox(Err.Description, MsgBoxStyle.Critical, "Failed Restore Process")
 
         RestoreWorld = False
