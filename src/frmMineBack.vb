@@ -1062,23 +1062,23 @@ Public Class frmMineBack
                 Dim vtBackupFolders As IEnumerable(Of String)
                 Dim liBackup As ListViewItem
                 Dim strDescription As String
-                Dim strLastBackup As String
+                Dim strBackup As String
 
                 vtBackupFolders = IO.Directory.EnumerateDirectories(strBackupFolder, "*.*")
 
                 lvwWorldBackups.ListViewItemSorter = Nothing
 
-                For Each strLastBackup In vtBackupFolders
-                    liBackup = lvwWorldBackups.Items.Add(IO.Path.GetFileName(strLastBackup))
+                For Each strBackup In vtBackupFolders
+                    liBackup = lvwWorldBackups.Items.Add(IO.Path.GetFileName(strBackup))
 
 
-                    liBackup.Tag = strLastBackup
+                    liBackup.Tag = strBackup
 
-                    liBackup.SubItems.Add(IO.Directory.GetCreationTime(strLastBackup).ToString)
-                    liBackup.SubItems.Add(IO.File.GetLastWriteTime(strLastBackup & "\level.dat").ToString)
+                    liBackup.SubItems.Add(IO.Directory.GetCreationTime(strBackup).ToString)
+                    liBackup.SubItems.Add(IO.File.GetLastWriteTime(strBackup & "\level.dat").ToString)
 
-                    If IO.File.Exists(strLastBackup & "\" & strBackupDesc) Then
-                        strDescription = IO.File.ReadAllText(strLastBackup & "\" & strBackupDesc)
+                    If IO.File.Exists(strBackup & "\" & strBackupDesc) Then
+                        strDescription = IO.File.ReadAllText(strBackup & "\" & strBackupDesc)
                     Else
                         strDescription = "No Description Provided"
                     End If
@@ -1529,7 +1529,7 @@ RestoreFailed:
     ''' confirmation covers the whole run, and declining deletes nothing.
     ''' </summary>
     Private Sub cmdCull_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCull.Click
-        Dim strAge As String
+        Dim strBackupFolder As String
 
         Dim vaDescriptor As ValueAndDescription
         Dim strPeriod As String
@@ -1548,13 +1548,13 @@ RestoreFailed:
         If lvwWorlds.SelectedItems.Count = 0 Then
             MsgBox("Please Select a world to Cull", MsgBoxStyle.OkOnly, "All Worlds culling not supported")
         Else
-            strAge = strMineCraftBackupPath & "\" & lvwWorlds.SelectedItems.Item(0).SubItems.Item(0).Text
-            If Not IO.Directory.Exists(strAge) Then
+            strBackupFolder = strMineCraftBackupPath & "\" & lvwWorlds.SelectedItems.Item(0).SubItems.Item(0).Text
+            If Not IO.Directory.Exists(strBackupFolder) Then
                 MsgBox("This world has never been backed up", MsgBoxStyle.OkOnly, "No Backups")
             Else
                 Dim vtBackupFolders As IEnumerable(Of String)
 
-                vtBackupFolders = IO.Directory.EnumerateDirectories(strAge, "*.*")
+                vtBackupFolders = IO.Directory.EnumerateDirectories(strBackupFolder, "*.*")
                 ' At least two backups are needed, since one is always kept.
                 If vtBackupFolders.Count > 1 Then
 
