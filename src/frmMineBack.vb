@@ -196,7 +196,7 @@ Public Class frmMineBack
     Private Function ReadTag(ByRef strDataStream As Byte(), ByRef iIndex As Integer, ByRef strName As String, ByRef bData() As Byte) As TagType
 
         Dim bRecognisedTag As Boolean
-        Dim bTempData As Byte
+        Dim bNameLength As Byte
         Dim lDataSize As Long = 0
         Dim ttTagType As TagType
 
@@ -216,16 +216,16 @@ Public Class frmMineBack
         iIndex += 1 'Old skip this byte (That we will use in a sec)
         ' Only the second byte of the name length is used, so names run to 255 bytes. 08 00 09
         ' followed by LevelName reads as a string tag with a 9-byte name.
-        bTempData = strDataStream(iIndex) 'Note length is first byte not second least 
+        bNameLength = strDataStream(iIndex) 'Note length is first byte not second least 
         iIndex += 1 'significant as per little endian standard for numbers
 
         'Read and advance index past NAME (If one is specified)
-        If bTempData > 0 Then
+        If bNameLength > 0 Then
             strName = ""
-            While bTempData <> 0
+            While bNameLength <> 0
                 strName = strName & Chr(strDataStream(iIndex))
                 iIndex += 1
-                bTempData -= 1
+                bNameLength -= 1
             End While
         End If
 
@@ -341,7 +341,7 @@ Public Class frmMineBack
         '04 00 - 2 Bytes indicating Length of Name LEAST significant byte first (little endian ?)
         '4C 65 76 65 6C 4E 61 6D 65 - Name (String value as defined by length above - Characters of "LevelName")
 
-        Dim strTemp As String = ""
+        Dim strTagName As String = ""
 
         'This string name relates to the last value
         'being loaded into data. Once the Correct NAME is encountered
@@ -361,12 +361,12 @@ Public Class frmMineBack
             ReDim bDataValue(0)
             ' bDataValue is reset on each pass, so a tag without data yields one zero byte rather
             ' than the previous tag's data.
-            ttTagType = ReadTag(strData, iIndex, strTemp, bDataValue)
-        Loop Until strTemp = strLevelName Or ttTagType = TagType.Tag_Invalid Or iIndex >= strData.Length
+            ttTagType = ReadTag(strData, iIndex, strTagName, bDataValue)
+        Loop Until strTagName = strLevelName Or ttTagType = TagType.Tag_Invalid Or iIndex >= strData.Length
 
 
 
-        If strTemp = strLevelName Then
+        If strTagName = strLevelName Then
             ' The trailing zero byte left by ReadTag's sizing is not part of the text.
             Return System.Text.Encoding.ASCII.GetString(bDataValue, 0, bDataValue.Length - 1)
         Else
