@@ -8,12 +8,10 @@ Friend Class ListViewItemComparer
         col = column
     End Sub
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
-        Dim returnVal As Integer = -1
         ' CDate throws if the cell text is not a valid date.
         Dim testD1 As Date = CDate(CType(x, ListViewItem).SubItems(col).Text)
         Dim testD2 As Date = CDate(CType(y, ListViewItem).SubItems(col).Text)
         ' Passing y before x reverses the order, so newer dates sort first.
-        returnVal = Date.Compare(testD2, testD1)
-        Return returnVal
+        Return Date.Compare(testD2, testD1)
     End Function
 End Class

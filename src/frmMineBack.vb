@@ -94,9 +94,7 @@ Public Class frmMineBack
     ''' </summary>
     Private Function ToTag(ByVal lValue As Long) As TagType
 
-        Dim tTemp As TagType = CType(lValue, TagType)
-
-        ToTag = tTemp
+        ToTag = CType(lValue, TagType)
     End Function
 
     'iIndex passed is index value of first data byte (after name length)
@@ -209,7 +207,7 @@ Public Class frmMineBack
 
         iIndex += 1
         'Bring back NO of bytes to identify DATA length after this TAG
-        lDataSize = CInt(GetTagSize(ttTagType, bRecognisedTag))
+        lDataSize = GetTagSize(ttTagType, bRecognisedTag)
         If Not bRecognisedTag Then Return ttTagType
 
         'Read (possible)name length (and advance index past this byte)
@@ -502,8 +500,7 @@ Public Class frmMineBack
     ''' valid.
     ''' </summary>
     Public Function CommandLineValid(ByVal strMineCraftApp As String) As Boolean
-        Dim bTestExists As Boolean = IO.File.Exists(strMineCraftApp)
-        CommandLineValid = bTestExists Or IO.File.Exists(UnQuote(strMineCraftApp.Split({" "c})(0)))
+        CommandLineValid = IO.File.Exists(strMineCraftApp) Or IO.File.Exists(UnQuote(strMineCraftApp.Split({" "c})(0)))
     End Function
 
     ''' <summary>
@@ -606,14 +603,9 @@ Public Class frmMineBack
         ' boxes are not filled yet.
         SaveSettings(True)
 
-        Dim SizeTemp As New System.Drawing.Size()
-        With SizeTemp
-            .Width = Me.Width
-            .Height = Me.Height
-        End With
         ' The designed size becomes the minimum, so the resize arithmetic never works on a smaller
         ' form.
-        Me.MinimumSize = SizeTemp
+        Me.MinimumSize = Me.Size
 
         txtBackupInterval.Text = txtBackupInterval.Text.ToString
 
