@@ -28,7 +28,7 @@ Partial Class frmMineBack
         Me.cmdBackup = New System.Windows.Forms.Button()
         Me.cmdRestore = New System.Windows.Forms.Button()
         Me.cmdLaunch = New System.Windows.Forms.Button()
-        Me.ttRenderer = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ttToolTip = New System.Windows.Forms.ToolTip(Me.components)
         Me.cmdCull = New System.Windows.Forms.Button()
         Me.cmdDelete = New System.Windows.Forms.Button()
         Me.chkBackupSonar = New System.Windows.Forms.CheckBox()
@@ -94,7 +94,7 @@ Partial Class frmMineBack
         Me.cmdBackup.Size = New System.Drawing.Size(120, 34)
         Me.cmdBackup.TabIndex = 4
         Me.cmdBackup.Text = "&Backup"
-        Me.ttRenderer.SetToolTip(Me.cmdBackup, "Click to backup the selected world.")
+        Me.ttToolTip.SetToolTip(Me.cmdBackup, "Click to backup the selected world.")
         Me.cmdBackup.UseVisualStyleBackColor = True
         '
         'cmdRestore
@@ -107,7 +107,7 @@ Partial Class frmMineBack
         Me.cmdRestore.Size = New System.Drawing.Size(120, 36)
         Me.cmdRestore.TabIndex = 5
         Me.cmdRestore.Text = "&Restore"
-        Me.ttRenderer.SetToolTip(Me.cmdRestore, "Restore the selected backup over the current world (a backup is made of the curre" & _
+        Me.ttToolTip.SetToolTip(Me.cmdRestore, "Restore the selected backup over the current world (a backup is made of the curre" & _
         "nt world first)")
         Me.cmdRestore.UseVisualStyleBackColor = True
         '
@@ -133,7 +133,7 @@ Partial Class frmMineBack
         Me.cmdCull.Size = New System.Drawing.Size(120, 36)
         Me.cmdCull.TabIndex = 16
         Me.cmdCull.Text = "&Cull"
-        Me.ttRenderer.SetToolTip(Me.cmdCull, "Delete archive backups which are older than 1 month (excluding first backup if a" & _
+        Me.ttToolTip.SetToolTip(Me.cmdCull, "Delete archive backups which are older than 1 month (excluding first backup if a" & _
         "ll backups are historic)")
         Me.cmdCull.UseVisualStyleBackColor = True
         '
@@ -148,7 +148,7 @@ Partial Class frmMineBack
         Me.cmdDelete.Size = New System.Drawing.Size(120, 36)
         Me.cmdDelete.TabIndex = 20
         Me.cmdDelete.Text = "&Delete"
-        Me.ttRenderer.SetToolTip(Me.cmdDelete, "Permenantly delete the selected backup archive.")
+        Me.ttToolTip.SetToolTip(Me.cmdDelete, "Permenantly delete the selected backup archive.")
         Me.cmdDelete.UseVisualStyleBackColor = True
         '
         'chkBackupSonar
@@ -161,7 +161,7 @@ Partial Class frmMineBack
         Me.chkBackupSonar.Size = New System.Drawing.Size(147, 21)
         Me.chkBackupSonar.TabIndex = 19
         Me.chkBackupSonar.Text = "Beep (On Backup)"
-        Me.ttRenderer.SetToolTip(Me.chkBackupSonar, "When checked MineBack will emit a beep everytime a backup is made. Just for your " & _
+        Me.ttToolTip.SetToolTip(Me.chkBackupSonar, "When checked MineBack will emit a beep everytime a backup is made. Just for your " & _
         "peace of mind in game.")
         Me.chkBackupSonar.UseVisualStyleBackColor = False
         '
@@ -174,7 +174,7 @@ Partial Class frmMineBack
         Me.cmdOptions.Size = New System.Drawing.Size(120, 34)
         Me.cmdOptions.TabIndex = 20
         Me.cmdOptions.Text = "&Settings"
-        Me.ttRenderer.SetToolTip(Me.cmdOptions, "Click to set MineCraft path settings.")
+        Me.ttToolTip.SetToolTip(Me.cmdOptions, "Click to set MineCraft path settings.")
         Me.cmdOptions.UseVisualStyleBackColor = True
         '
         'txtDescribe
@@ -185,7 +185,7 @@ Partial Class frmMineBack
         Me.txtDescribe.Name = "txtDescribe"
         Me.txtDescribe.Size = New System.Drawing.Size(366, 22)
         Me.txtDescribe.TabIndex = 6
-        Me.ttRenderer.SetToolTip(Me.txtDescribe, "Enter a description to be saved with the backup.")
+        Me.ttToolTip.SetToolTip(Me.txtDescribe, "Enter a description to be saved with the backup.")
         '
         'tmrCheckRunning
         '
@@ -432,7 +432,7 @@ Partial Class frmMineBack
     Friend WithEvents colBackupDescription As System.Windows.Forms.ColumnHeader
     Friend WithEvents colWorldDate As System.Windows.Forms.ColumnHeader
     Friend WithEvents cmdLaunch As System.Windows.Forms.Button
-    Friend WithEvents ttRenderer As System.Windows.Forms.ToolTip
+    Friend WithEvents ttToolTip As System.Windows.Forms.ToolTip
     Friend WithEvents tmrCheckRunning As System.Windows.Forms.Timer
     Friend WithEvents chkAutoBackup As System.Windows.Forms.CheckBox
     Friend WithEvents txtBackupInterval As System.Windows.Forms.TextBox

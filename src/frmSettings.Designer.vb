@@ -37,7 +37,7 @@ Partial Class frmSettings
         Me.cmdClientSpec = New System.Windows.Forms.Button()
         Me.fileBrowse = New System.Windows.Forms.OpenFileDialog()
         Me.cmdReset = New System.Windows.Forms.Button()
-        Me.ttRenderer = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ttToolTip = New System.Windows.Forms.ToolTip(Me.components)
         Me.cmdSkin = New System.Windows.Forms.Button()
         Me.txtGameClient = New System.Windows.Forms.TextBox()
         Me.txtDataPath = New System.Windows.Forms.TextBox()
@@ -129,7 +129,7 @@ Partial Class frmSettings
         Me.cmdAppPath.Size = New System.Drawing.Size(28, 23)
         Me.cmdAppPath.TabIndex = 13
         Me.cmdAppPath.Text = ".."
-        Me.ttRenderer.SetToolTip(Me.cmdAppPath, "Browse to the location where the MineCraft application is stored.")
+        Me.ttToolTip.SetToolTip(Me.cmdAppPath, "Browse to the location where the MineCraft application is stored.")
         Me.cmdAppPath.UseVisualStyleBackColor = True
         '
         'cmdSavePath
@@ -140,7 +140,7 @@ Partial Class frmSettings
         Me.cmdSavePath.Size = New System.Drawing.Size(28, 23)
         Me.cmdSavePath.TabIndex = 14
         Me.cmdSavePath.Text = ".."
-        Me.ttRenderer.SetToolTip(Me.cmdSavePath, "Browse for the location of your MineCraft saves.")
+        Me.ttToolTip.SetToolTip(Me.cmdSavePath, "Browse for the location of your MineCraft saves.")
         Me.cmdSavePath.UseVisualStyleBackColor = True
         '
         'cmdBackupPath
@@ -151,7 +151,7 @@ Partial Class frmSettings
         Me.cmdBackupPath.Size = New System.Drawing.Size(28, 23)
         Me.cmdBackupPath.TabIndex = 15
         Me.cmdBackupPath.Text = ".."
-        Me.ttRenderer.SetToolTip(Me.cmdBackupPath, "Browse for the location to store the backups.")
+        Me.ttToolTip.SetToolTip(Me.cmdBackupPath, "Browse for the location to store the backups.")
         Me.cmdBackupPath.UseVisualStyleBackColor = True
         '
         'cmdClientSpec
@@ -162,7 +162,7 @@ Partial Class frmSettings
         Me.cmdClientSpec.Size = New System.Drawing.Size(28, 23)
         Me.cmdClientSpec.TabIndex = 16
         Me.cmdClientSpec.Text = ".."
-        Me.ttRenderer.SetToolTip(Me.cmdClientSpec, "Browse for game client executable.")
+        Me.ttToolTip.SetToolTip(Me.cmdClientSpec, "Browse for game client executable.")
         Me.cmdClientSpec.UseVisualStyleBackColor = True
         '
         'fileBrowse
@@ -188,7 +188,7 @@ Partial Class frmSettings
         Me.cmdSkin.Size = New System.Drawing.Size(28, 23)
         Me.cmdSkin.TabIndex = 20
         Me.cmdSkin.Text = ".."
-        Me.ttRenderer.SetToolTip(Me.cmdSkin, "Browse for the location to store the backups.")
+        Me.ttToolTip.SetToolTip(Me.cmdSkin, "Browse for the location to store the backups.")
         Me.cmdSkin.UseVisualStyleBackColor = True
         '
         'txtGameClient
@@ -200,7 +200,7 @@ Partial Class frmSettings
         Me.txtGameClient.Size = New System.Drawing.Size(392, 22)
         Me.txtGameClient.TabIndex = 10
         Me.txtGameClient.Text = My.MySettings.Default.Mine_Craft_Game_Client_FileSpec
-        Me.ttRenderer.SetToolTip(Me.txtGameClient, "Enter path of game client executable or enter command line which will launch the " &
+        Me.ttToolTip.SetToolTip(Me.txtGameClient, "Enter path of game client executable or enter command line which will launch the " &
         "game.")
         '
         'txtDataPath
@@ -214,7 +214,7 @@ Partial Class frmSettings
         Me.txtDataPath.Size = New System.Drawing.Size(392, 22)
         Me.txtDataPath.TabIndex = 2
         Me.txtDataPath.Text = My.MySettings.Default.Mine_Craft_Data_Path
-        Me.ttRenderer.SetToolTip(Me.txtDataPath, "Browse for the location where MineCraft stores its settings.")
+        Me.ttToolTip.SetToolTip(Me.txtDataPath, "Browse for the location where MineCraft stores its settings.")
         '
         'cmdRemoveSkin
         '
@@ -225,7 +225,7 @@ Partial Class frmSettings
         Me.cmdRemoveSkin.Size = New System.Drawing.Size(79, 25)
         Me.cmdRemoveSkin.TabIndex = 21
         Me.cmdRemoveSkin.Text = "&Remove"
-        Me.ttRenderer.SetToolTip(Me.cmdRemoveSkin, "Browse for the location to store the backups.")
+        Me.ttToolTip.SetToolTip(Me.cmdRemoveSkin, "Browse for the location to store the backups.")
         Me.cmdRemoveSkin.UseVisualStyleBackColor = True
         '
         'Label1
@@ -373,7 +373,7 @@ Partial Class frmSettings
     Friend WithEvents cmdClientSpec As System.Windows.Forms.Button
     Friend WithEvents fileBrowse As System.Windows.Forms.OpenFileDialog
     Friend WithEvents cmdReset As System.Windows.Forms.Button
-    Friend WithEvents ttRenderer As System.Windows.Forms.ToolTip
+    Friend WithEvents ttToolTip As System.Windows.Forms.ToolTip
     Friend WithEvents cmdSkin As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents txtSkin As System.Windows.Forms.TextBox
